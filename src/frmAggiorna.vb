@@ -19,7 +19,7 @@ Public Class frmAggiorna
         fileConfig = If(Application.StartupPath.EndsWith("Debug"), Application.StartupPath.Replace("\bin\Debug", "\Config\config.ini"),
         Application.StartupPath & "\Resources\Config\config.ini")
         consuntivazionePath = System.Windows.Forms.Application.ExecutablePath.Replace("CheckUpdates.exe", "Consuntivazione.exe")
-        xmlURL = "https://raw.githubusercontent.com/garmeNia/Consuntivazione_Portable/main/versione.xml"
+        xmlURL = If(Environment.GetEnvironmentVariable("CHECKUPDATES_XMLURL"), "https://raw.githubusercontent.com/garmeNia/Consuntivazione_Portable/main/versione.xml")
         client = New WebClient()
         data = client.DownloadString(xmlURL) 'scarica il file XML come stringa di caratteri
         xmlDoc = New XmlDocument()
