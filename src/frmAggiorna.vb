@@ -50,28 +50,28 @@ Public Class frmAggiorna
     End Sub
 
     Public Sub leggiConfig()
-        Dim file As New System.IO.StreamReader(fileConfig)
-        Dim line = file.ReadLine()
-        Dim sezione As String = ""
-        Dim posizione As Integer
-        Dim stringaImpostazione As String
-        Do
-            If line.StartsWith("[") Then
-                sezione = line.Replace("[", "")
-                sezione = sezione.Replace("]", "")
-                line = file.ReadLine()
-            End If
-            'Leggi impostazioni della ApplicationInfo
-            If sezione = "ApplicationInfo" Then
-                posizione = line.IndexOf("=") + 1
-                stringaImpostazione = line.Substring(posizione, line.Length - posizione)
-                If line.Contains("Versione") Then
-                    currentVersion = stringaImpostazione
+        Using file As New System.IO.StreamReader(fileConfig)
+            Dim line = file.ReadLine()
+            Dim sezione As String = ""
+            Dim posizione As Integer
+            Dim stringaImpostazione As String
+            Do
+                If line.StartsWith("[") Then
+                    sezione = line.Replace("[", "")
+                    sezione = sezione.Replace("]", "")
+                    line = file.ReadLine()
                 End If
-            End If
-            line = file.ReadLine()
-        Loop Until line Is Nothing
-        file.Close()
+                'Leggi impostazioni della ApplicationInfo
+                If sezione = "ApplicationInfo" AndAlso line IsNot Nothing Then
+                    posizione = line.IndexOf("=") + 1
+                    stringaImpostazione = line.Substring(posizione, line.Length - posizione)
+                    If line.Split("="c)(0).Trim() = "Versione" Then
+                        currentVersion = stringaImpostazione
+                    End If
+                End If
+                line = file.ReadLine()
+            Loop Until line Is Nothing
+        End Using
     End Sub
     Public Function CheckForUpdates()
         xmlDoc.LoadXml(data)
@@ -93,6 +93,7 @@ Public Class frmAggiorna
         req.Method = "HEAD" ' Richiedi solo le intestazioni del file senza scaricarlo
         Dim resp As HttpWebResponse = req.GetResponse()
         dimensione = resp.ContentLength
+        resp.Close()
         Dim count As Integer = 0
         While dimensione >= 1000 And count < 3
             dimensione /= 1024
@@ -155,19 +156,19 @@ Public Class frmAggiorna
         Dim impostazione As String = "Versione"
         Dim nuovoValore As String = currentVersion
         'modifica lo stato del download
-        Dim file As New System.IO.StreamReader(fileConfig)
-        Dim fileNew As New System.IO.StreamWriter(System.IO.Path.ChangeExtension(fileConfig, "tmp"))
-        Dim line = file.ReadLine()
-        Do
-            If line.Contains(impostazione) Then
-                fileNew.WriteLine(impostazione & "=" & nuovoValore)
-            Else
-                fileNew.WriteLine(line)
-            End If
-            line = file.ReadLine()
-        Loop Until line Is Nothing
-        file.Close()
-        fileNew.Close()
+        Using file As New System.IO.StreamReader(fileConfig), fileNew As New System.IO.StreamWriter(System.IO.Path.ChangeExtension(fileConfig, "tmp"))
+            Dim line = file.ReadLine()
+            Dim sezione As String = ""
+            Do
+                If line.StartsWith("[") Then sezione = line.Replace("[", "").Replace("]", "")
+                If sezione = "ApplicationInfo" AndAlso line.Split("="c)(0).Trim() = impostazione Then
+                    fileNew.WriteLine(impostazione & "=" & nuovoValore)
+                Else
+                    fileNew.WriteLine(line)
+                End If
+                line = file.ReadLine()
+            Loop Until line Is Nothing
+        End Using
         System.IO.File.Copy(System.IO.Path.ChangeExtension(fileConfig, "tmp"), fileConfig, True)
         System.IO.File.Delete(System.IO.Path.ChangeExtension(fileConfig, "tmp"))
     End Sub
