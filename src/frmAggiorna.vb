@@ -75,10 +75,10 @@ Public Class frmAggiorna
     End Sub
     Public Function CheckForUpdates()
         xmlDoc.LoadXml(data)
-        ' 5. Leggi la versione attuale dall'XML e confrontala con la versione dell'applicazione
+        ' Leggi la versione attuale dall'XML e confrontala con la versione dell'applicazione
         Dim xmlVersion As XmlNode = xmlDoc.SelectSingleNode("//version")
         latestVersion = xmlVersion.InnerText
-        ' 6. Mostra il messaggio di aggiornamento se la versione non è aggiornata
+        ' Mostra il messaggio di aggiornamento se la versione non è aggiornata
         If latestVersion = currentVersion Then Return False
         obbligatorio = xmlDoc.SelectSingleNode("//mandatory").InnerText
 
@@ -142,9 +142,9 @@ Public Class frmAggiorna
         File.Delete(consuntivazionePath)
         File.Move(tempFilePath, consuntivazionePath)
 
-        ' Avvia l'applicazione se non è già in esecuzione
         currentVersion = latestVersion
         modificaConfig()
+        ' Avvia l'applicazione se non è già in esecuzione
         Dim nomeProcesso As String = IO.Path.GetFileNameWithoutExtension(consuntivazionePath)
         If Process.GetProcessesByName(nomeProcesso).Length = 0 Then Process.Start(consuntivazionePath)
 
