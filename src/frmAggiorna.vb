@@ -84,8 +84,7 @@ Public Class frmAggiorna
 
         'changelog
         Dim urlChangeLog As String = xmlDoc.SelectSingleNode("//changelog").InnerText
-        Dim l() As Byte = client.DownloadData(urlChangeLog)
-        changeLog = System.Text.Encoding.UTF8.GetString(l)
+        changeLog = System.Text.Encoding.UTF8.GetString(client.DownloadData(urlChangeLog))
 
         ' Ottieni le dimensioni effettive del file senza scaricarlo
         Dim URL As String = xmlDoc.SelectSingleNode("//urlExe").InnerText
